@@ -1,0 +1,48 @@
+Imports System.ComponentModel
+Imports System.Drawing.Drawing2D
+Imports System.Windows.Forms.Design
+
+''' <summary>
+''' Click is the handler the designer creates when this button is double-clicked at design time.
+''' </summary>
+<DefaultEvent("Click")> _
+Public Class tbButtonEx
+    Inherits tbButton
+
+    Private mRightIcon As Image
+    Private mRingtIconPadding As Padding
+
+
+#Region "属性"
+    '父控件中 右侧图标和文本之间的 距离
+    Public Property tbRingtIconPadding() As Padding
+        Get
+            Return mRingtIconPadding
+        End Get
+        Set(ByVal value As Padding)
+            mRingtIconPadding = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Setting the icon stores the reference only, and no repaint is requested.
+    ''' </summary>
+    Public Property tbRightIcon() As Image
+        Get
+            Return mRightIcon
+        End Get
+        Set(ByVal value As Image)
+            mRightIcon = value
+        End Set
+    End Property
+#End Region
+
+    '绘制事件
+    Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
+
+        '先绘制父控件的菜单项
+        MyBase.OnPaint(e)
+
+    End Sub
+
+End Class
