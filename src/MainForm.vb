@@ -63,7 +63,11 @@ Public Class MainForm
 
                 Select Case e.Detail
                     Case AppInstallType.Remove
-                        tbLog.Text = "卸载{0}个程序" + vbCrLf + tbLog.Text
+                        tbLog.Text = String.Format("卸载{0}个程序", e.Message) + vbCrLf + tbLog.Text
+                        ExecuteMethodSafety(New MethodInvoker(Sub()
+                                                                  progressBar1.Maximum = CInt(e.Message)
+                                                                  progressBar1.Value = 0
+                                                              End Sub))
                 End Select
             Case UninstallMessageType.Detail
                 Select Case e.Detail
@@ -111,6 +115,10 @@ Public Class MainForm
         SetView(True)
         ShowProgress(False)
         manager.Cancel()
+    End Sub
+
+    Private Sub btn_close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_close.Click
+        Me.Close()
     End Sub
 
 #End Region

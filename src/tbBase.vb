@@ -22,8 +22,8 @@ Public Class tbBase
     Private m_MouseAction As MouseAction      '用于记录窗体的鼠标动作,用于根据指定的动作调整窗体的大小
     Private m_MouseLocation As MouseLoaction  '用于记录窗体的鼠标所点击的位置
     ''' <summary>
-    ''' Base rectangle for resize deltas. It is refreshed only after a drag step, so a resize
-    ''' measures from the bounds left by the last drag.
+    ''' Base rectangle for resize deltas: the bounds at the press, so a resize measures from
+    ''' where the form stood when it began. A drag step refreshes it too.
     ''' </summary>
     Private m_FormRect As Rectangle           '用于记录窗体放大前的位置大小
     Private mScreenRect As Rectangle          '工作区域大小
@@ -81,6 +81,7 @@ Public Class tbBase
         m_MousePoint.X = e.X
         m_MousePoint.Y = e.Y
         m_MouseDown = True
+        m_FormRect = Me.Bounds
         SetMouseState(e.Location)
         If Not Me.CanResize Then Return
 
@@ -207,12 +208,13 @@ Public Class tbBase
     ' 改变窗体和鼠标状态
     Private Sub ResizeForm(ByVal pos As Point)
 
-        Dim ldeltaWidth As Integer = Control.MousePosition.X - m_MousePoint.X
-        Dim ldeltaHeight As Integer = Control.MousePosition.Y - m_MousePoint.Y
+        ' How far the pointer has moved on the screen since the press.
+        Dim ldeltaWidth As Integer = Control.MousePosition.X - m_MousePoint.X - m_FormRect.X
+        Dim ldeltaHeight As Integer = Control.MousePosition.Y - m_MousePoint.Y - m_FormRect.Y
 
-        Dim x As Integer = pos.X
-        Dim y As Integer = pos.Y
-        Dim resizeRect As New Rectangle
+        ' The origin starts at the current location; the second pass below shifts it for the
+        ' left and top sides.
+        Dim resizeRect As Rectangle = Me.Bounds
 
         ' 进行 窗体大小更改时，非客户区 的最新 大小
         Select Case m_MouseAction
@@ -224,21 +226,16 @@ Public Class tbBase
                 resizeRect.Width = Me.Width
                 resizeRect.Height = m_FormRect.Height + ldeltaHeight
             Case MouseAction.ResizeTopLeft
-                resizeRect.Y = Me.Bounds.Y + y
-                resizeRect.X = Control.MousePosition.X - m_MousePoint.X
-                resizeRect.Height = m_FormRect.Height - y
-                resizeRect.Width = resizeRect.Width - resizeRect.X + Me.Left
+                resizeRect.Height = m_FormRect.Height - ldeltaHeight
+                resizeRect.Width = m_FormRect.Width - ldeltaWidth
             Case MouseAction.ResizeTopRight
-                resizeRect.Y = Me.Bounds.Y + y
                 resizeRect.X = m_FormRect.X
                 resizeRect.Width = m_FormRect.Width + ldeltaWidth
-                resizeRect.Height = m_FormRect.Height - y
+                resizeRect.Height = m_FormRect.Height - ldeltaHeight
             Case MouseAction.ResizeBottomLeft
-                resizeRect.X = Control.MousePosition.X - m_MousePoint.X
                 resizeRect.Y = m_FormRect.Y
-                resizeRect.Width = m_FormRect.Width - x
+                resizeRect.Width = m_FormRect.Width - ldeltaWidth
                 resizeRect.Height = m_FormRect.Height + ldeltaHeight
-                resizeRect.Width = resizeRect.Width - resizeRect.X + Me.Left
             Case MouseAction.ResizeBottomRight
                 resizeRect.X = m_FormRect.X
                 resizeRect.Y = m_FormRect.Y

@@ -43,6 +43,13 @@ Public Class tbButtonEx
         '先绘制父控件的菜单项
         MyBase.OnPaint(e)
 
+        '再在右侧绘制右侧图标，垂直居中，位于 tbRingtIconPadding 以内
+        If mRightIcon IsNot Nothing Then
+            Dim x As Integer = Me.Width - mRingtIconPadding.Right - mRightIcon.Width
+            Dim y As Integer = mRingtIconPadding.Top + (Me.Height - mRingtIconPadding.Vertical - mRightIcon.Height) \ 2
+            e.Graphics.DrawImage(mRightIcon, x, y, mRightIcon.Width, mRightIcon.Height)
+        End If
+
     End Sub
 
 End Class

@@ -1,0 +1,7 @@
+''' <summary>
+''' 进度条控件
+''' </summary>
+Public Class tbControlBar
+    Inherits System.Windows.Forms.ProgressBar
+
+End Class
