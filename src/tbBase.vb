@@ -336,6 +336,7 @@ Public Class tbBase
         Select Case m.Msg
             Case Win32.WM_NCHITTEST      '处理收到的鼠标ｎｃ信息
                 Me.WmNcHitTest(m)
+                Return
             Case Win32.WM_NCLBUTTONDOWN   ' 处理按下鼠标左键信息
                 Me.WmNcActive(m)
             Case Win32.WM_GETMINMAXINFO   ' 获取窗体最大和最小尺寸信息
@@ -348,7 +349,8 @@ Public Class tbBase
                 End If
         End Select
 
-        ' The three messages handled above still reach the base after their own handler.
+        ' The other two messages handled above still reach the base after their own handler. The
+        ' hit test does not, since the base would overwrite its answer.
         MyBase.WndProc(m)
 
     End Sub
