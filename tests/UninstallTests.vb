@@ -54,9 +54,12 @@ Public Class UninstallTests
         Dim codes() As String = ListPrograms("iTunes", "Bonjour")
         UseStubs(True)
         Using form As MainForm = ShowMainForm()
+            ' Cancel is clicked while the log shows that iTunes is being removed.
+            Dim log As Control = form.Controls.Find("tbLog", True)(0)
+            AddHandler log.TextChanged, Sub()
+                                            If log.Text.StartsWith(" 正在卸载iTunes") Then form.btnCancel.PerformClick()
+                                        End Sub
             form.btnStart.PerformClick()
-            Pump(Function() LogOf(form).Contains("正在卸载iTunes"))
-            form.btnCancel.PerformClick()
             Pump(Function() LogOf(form).Contains("iTunes 卸载完成"))
             Threading.Thread.Sleep(300)
             Application.DoEvents()
@@ -69,15 +72,17 @@ Public Class UninstallTests
     End Sub
 
     <Fact>
-    Public Sub OnlyNamesStartingWithAnAppleNameAreRemovedInAppleOrder()
+    Public Sub OnlyNamesStartingWithAnAppleNameAreRemovedInAppleOrderOnTheCallersThread()
         ListPrograms("Apple Application Support (32-bit)", "Bonjour", "QuickTime 7", "My iTunes Helper",
                      "Apple Mobile Device Support", "iTunes", "Apple Software Update")
         ListProgram("Apple Application Support (64-bit)", "SOFTWARE\Wow6432Node\Microsoft")
         UseStubs(False)
         Dim names As New List(Of String)
+        Dim threads As New HashSet(Of Integer)
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         Dim manager As AppUnistaller = AppUnistaller.CreateInstance()
         AddHandler manager.Progress, Sub(sender, e)
+                                         threads.Add(Threading.Thread.CurrentThread.ManagedThreadId)
                                          If e.Detail = AppInstallType.Uninstalling Then names.Add(e.Message)
                                      End Sub
         manager.StartUnistall()
@@ -85,6 +90,7 @@ Public Class UninstallTests
 
         Assert.Equal({"iTunes", "Apple Software Update", "Apple Mobile Device Support", "Bonjour",
                       "Apple Application Support (32-bit)", "Apple Application Support (64-bit)"}, names)
+        Assert.Equal({Threading.Thread.CurrentThread.ManagedThreadId}, threads)
     End Sub
 
 End Class
