@@ -10,7 +10,7 @@ Imports System.Threading
 Friend Module TestSupport
 
     Private ReadOnly mPath As String = Environment.GetEnvironmentVariable("PATH")
-    Private ReadOnly mUninstall As String = UseTemporaryRegistry()
+    Private ReadOnly mSoftware As String = UseTemporaryRegistry()
 
     Private Function UseTemporaryRegistry() As String
         Dim root As String = Path.Combine(Path.GetTempPath(), "itunes-uninstaller-" & Guid.NewGuid().ToString("N"))
@@ -22,7 +22,7 @@ Friend Module TestSupport
     ''' Removes every listed program, then lists these names; returns their product codes.
     ''' </summary>
     Public Function ListPrograms(ParamArray names() As String) As String()
-        If Directory.Exists(mUninstall) Then Directory.Delete(mUninstall, True)
+        If Directory.Exists(mSoftware) Then Directory.Delete(mSoftware, True)
         Return Array.ConvertAll(names, Function(name) ListProgram(name, "SOFTWARE\Microsoft"))
     End Function
 
@@ -35,7 +35,7 @@ Friend Module TestSupport
     End Function
 
     Public Function IsListed(ByVal code As String) As Boolean
-        Return Directory.Exists(Path.Combine(mUninstall, "microsoft", "windows", "currentversion", "uninstall", code))
+        Return Directory.Exists(Path.Combine(mSoftware, "microsoft", "windows", "currentversion", "uninstall", code))
     End Function
 
     ''' <summary>
