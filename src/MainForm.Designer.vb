@@ -189,6 +189,7 @@ Partial Class MainForm
         '
         'MainForm
         '
+        Me.CanResize = True
         Me.ClientSize = New System.Drawing.Size(480, 320)
         Me.Controls.Add(Me.pnlTop)
         Me.Controls.Add(Me.pnlButtons1)

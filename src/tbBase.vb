@@ -1,6 +1,7 @@
 ''' <summary>
-''' Base for borderless forms. A press within 3 pixels of an edge or corner resizes the form, and a
-''' press elsewhere drags it. The result is kept inside the screen's working area.
+''' Base for borderless forms. A press within 3 pixels of an edge or corner resizes the form while
+''' CanResize is true, and a press elsewhere drags it. The result is kept inside the screen's
+''' working area.
 ''' </summary>
 Public Class tbBase
     Inherits System.Windows.Forms.Form
@@ -107,7 +108,7 @@ Public Class tbBase
                     Me.Location = CheckScreenPosition(Control.MousePosition - New Size(m_MousePoint))
 
                     m_FormRect = Me.Bounds
-                ElseIf (m_MouseAction <> MouseAction.None) Then
+                ElseIf (m_MouseAction <> MouseAction.None) AndAlso Me.CanResize Then
                     ' 鼠标按下，窗体处于 OnResize 状态时，则计算
                     ResizeForm(e.Location)
                 End If
@@ -220,9 +221,12 @@ Public Class tbBase
         Select Case m_MouseAction
 
             Case MouseAction.ResizeHorizontal
+                ' From the left or top edge, a move outward (negative delta) makes the form larger.
+                If m_MouseLocation = MouseLoaction.Left Then ldeltaWidth = -ldeltaWidth
                 resizeRect.Width = m_FormRect.Width + ldeltaWidth
                 resizeRect.Height = m_FormRect.Height
             Case MouseAction.ResizeVertical
+                If m_MouseLocation = MouseLoaction.Top Then ldeltaHeight = -ldeltaHeight
                 resizeRect.Width = Me.Width
                 resizeRect.Height = m_FormRect.Height + ldeltaHeight
             Case MouseAction.ResizeTopLeft
@@ -252,10 +256,12 @@ Public Class tbBase
 
             Case MouseAction.ResizeHorizontal
                 ' Horizontal resizes keep the original left edge, and vertical resizes keep the
-                ' original top.
+                ' original top, unless the press was on that edge: then it shifts as for a corner.
                 resizeRect.X = m_FormRect.Location.X
+                If m_MouseLocation = MouseLoaction.Left Then resizeRect.X = Me.Left - mDiffW
             Case MouseAction.ResizeVertical
                 resizeRect.Y = m_FormRect.Location.Y
+                If m_MouseLocation = MouseLoaction.Top Then resizeRect.Y = Me.Top - mDiffH
             Case MouseAction.ResizeTopLeft
                 resizeRect.X = resizeRect.X - mDiffW
                 resizeRect.Y = resizeRect.Y - mDiffH
@@ -394,13 +400,10 @@ Public Class tbBase
         ' it back.
         Dim lMinMaxInfo As MinMaxInfo = CType(m.GetLParam(GetType(MinMaxInfo)), MinMaxInfo)
 
-        ' The maximum position and size start at zero. The sizes are then replaced from
-        ' MaximumSize and MinimumSize where those are nonzero, and otherwise the minimum Windows
-        ' supplied stays.
+        ' The maximum position starts at zero. The sizes are then replaced from MaximumSize and
+        ' MinimumSize where those are nonzero, and otherwise the sizes Windows supplied stay.
         lMinMaxInfo.maxPosition.X = 0
         lMinMaxInfo.maxPosition.Y = 0
-        lMinMaxInfo.maxSize.Width = 0
-        lMinMaxInfo.maxSize.Height = 0
 
         If (Me.MaximumSize.Width <> 0) Then lMinMaxInfo.maxSize.Width = Me.MaximumSize.Width
         If (Me.MaximumSize.Height <> 0) Then lMinMaxInfo.maxSize.Height = Me.MaximumSize.Height

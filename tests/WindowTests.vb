@@ -95,28 +95,50 @@ Public Class WindowTests
             form.Mouse("up", 800, 700)
 
             ' The top-left corner moves while the bottom-right one stays, down to MinimumSize.
-            form.CanResize = False
             form.Mouse("down", 101, 101)
             form.Mouse("move", 151, 131)
             Assert.Equal(New Rectangle(150, 130, 450, 350), form.Bounds)
             form.Mouse("move", 500, 500)
             Assert.Equal(New Rectangle(400, 330, 200, 150), form.Bounds)
-            Assert.Equal(1, raised)
+
+            ' The left edge, the top edge and the bottom-left corner move while the opposite sides stay.
+            form.Mouse("down", 401, 400)
+            form.Mouse("move", 351, 400)
+            Assert.Equal(New Rectangle(350, 330, 250, 150), form.Bounds)
+            form.Mouse("down", 450, 331)
+            form.Mouse("move", 450, 301)
+            Assert.Equal(New Rectangle(350, 300, 250, 180), form.Bounds)
+            form.Mouse("down", 351, 479)
+            form.Mouse("move", 331, 499)
+            Assert.Equal(New Rectangle(330, 300, 270, 200), form.Bounds)
+            form.Mouse("up", 331, 499)
+            Assert.Equal(5, raised)
+
+            form.CanResize = False
+            form.Mouse("down", 599, 499)
+            form.Mouse("move", 649, 549)
+            Assert.Equal(New Rectangle(330, 300, 270, 200), form.Bounds)
+            Assert.Equal(5, raised)
         End Using
     End Sub
 
     <Fact>
     Public Sub WndProcAnswersMinMaxInfoHitTestAndSysCommand()
         Using form As New MouseForm()
-            form.MinimumSize = New Size(200, 150)
-            form.MaximumSize = New Size(500, 380)
+            ' With MaximumSize at zero the maximum that Windows supplies stays.
             Dim info As IntPtr = Marshal.AllocHGlobal(Marshal.SizeOf(GetType(MinMaxInfo)))
-            Marshal.StructureToPtr(New MinMaxInfo(), info, False)
-            form.Send(Win32.WM_GETMINMAXINFO, IntPtr.Zero, info)
-            Dim written As MinMaxInfo = CType(Marshal.PtrToStructure(info, GetType(MinMaxInfo)), MinMaxInfo)
+            Dim supplied As New MinMaxInfo()
+            supplied.maxSize = New Size(1024, 768)
+            For Each maximum As Size In {Size.Empty, New Size(500, 380)}
+                form.MinimumSize = New Size(200, 150)
+                form.MaximumSize = maximum
+                Marshal.StructureToPtr(supplied, info, False)
+                form.Send(Win32.WM_GETMINMAXINFO, IntPtr.Zero, info)
+                Dim written As MinMaxInfo = CType(Marshal.PtrToStructure(info, GetType(MinMaxInfo)), MinMaxInfo)
+                Assert.Equal(If(maximum.IsEmpty, supplied.maxSize, maximum), written.maxSize)
+                Assert.Equal(New Size(200, 150), written.minSize)
+            Next
             Marshal.FreeHGlobal(info)
-            Assert.Equal(New Size(500, 380), written.maxSize)
-            Assert.Equal(New Size(200, 150), written.minSize)
 
             Assert.Equal(New IntPtr(1), form.Send(Win32.WM_NCHITTEST, IntPtr.Zero, IntPtr.Zero))
             form.FormBorderStyle = FormBorderStyle.FixedToolWindow
