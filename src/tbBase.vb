@@ -94,11 +94,6 @@ Public Class tbBase
     Protected Overrides Sub OnMouseMove(ByVal e As System.Windows.Forms.MouseEventArgs)
         If e.Button = MouseButtons.Left Then
             '当鼠标移动时，应分两种情况，分别处理
-            '获取鼠标按下时的位置
-            Dim ldelta As SizeF
-            ldelta.Width = e.X - m_MousePoint.X
-            ldelta.Height = e.Y - m_MousePoint.Y
-
             If m_MouseDown Then
 
                 If (m_MouseAction = MouseAction.Drag) Then
