@@ -101,7 +101,7 @@ Public Class MainForm
         ' The handler is attached before starting so the earliest Count and Detail messages reach
         ' the log.
         AddHandler manager.Progress, AddressOf UninstallProgress
-        manager.startunistall()
+        manager.StartUnistall()
 
     End Sub
 

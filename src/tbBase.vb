@@ -364,7 +364,7 @@ Public Class tbBase
     Private Sub WmNcHitTest(ByRef m As System.Windows.Forms.Message)
         ' While moving is disabled, the hit test returns fixed values. The second value applies
         ' only to a FixedToolWindow whose MaximumSize equals the primary screen bounds.
-        If Not Me.CanBeMove Then
+        If Not Me.CanbeMove Then
             If Me.FormBorderStyle = FormBorderStyle.FixedToolWindow AndAlso _
                 Me.MaximumSize.Width = Screen.PrimaryScreen.Bounds.Width AndAlso _
                     Me.MaximumSize.Height = Screen.PrimaryScreen.Bounds.Height Then
