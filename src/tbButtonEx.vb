@@ -10,17 +10,17 @@ Public Class tbButtonEx
     Inherits tbButton
 
     Private mRightIcon As Image
-    Private mRingtIconPadding As Padding
+    Private mRightIconPadding As Padding
 
 
 #Region "属性"
     '父控件中 右侧图标和文本之间的 距离
-    Public Property tbRingtIconPadding() As Padding
+    Public Property tbRightIconPadding() As Padding
         Get
-            Return mRingtIconPadding
+            Return mRightIconPadding
         End Get
         Set(ByVal value As Padding)
-            mRingtIconPadding = value
+            mRightIconPadding = value
         End Set
     End Property
 
@@ -43,10 +43,10 @@ Public Class tbButtonEx
         '先绘制父控件的菜单项
         MyBase.OnPaint(e)
 
-        '再在右侧绘制右侧图标，垂直居中，位于 tbRingtIconPadding 以内
+        '再在右侧绘制右侧图标，垂直居中，位于 tbRightIconPadding 以内
         If mRightIcon IsNot Nothing Then
-            Dim x As Integer = Me.Width - mRingtIconPadding.Right - mRightIcon.Width
-            Dim y As Integer = mRingtIconPadding.Top + (Me.Height - mRingtIconPadding.Vertical - mRightIcon.Height) \ 2
+            Dim x As Integer = Me.Width - mRightIconPadding.Right - mRightIcon.Width
+            Dim y As Integer = mRightIconPadding.Top + (Me.Height - mRightIconPadding.Vertical - mRightIcon.Height) \ 2
             e.Graphics.DrawImage(mRightIcon, x, y, mRightIcon.Width, mRightIcon.Height)
         End If
 

@@ -158,7 +158,7 @@ Public Class WindowTests
             Graphics.FromImage(icon).Clear(Color.Red)
             button.Size = New Size(100, 30)
             button.tbRightIcon = icon
-            button.tbRingtIconPadding = New Padding(0, 0, 5, 0)
+            button.tbRightIconPadding = New Padding(0, 0, 5, 0)
             button.DrawToBitmap(shot, New Rectangle(0, 0, 100, 30))
 
             Assert.Equal(Color.Red.ToArgb(), shot.GetPixel(90, 15).ToArgb())
